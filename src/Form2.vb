@@ -166,11 +166,12 @@ Public Class Form2
 
         ' This check must run before the first row is deselected below. Otherwise "NO DATA" would
         ' show even when rows exist.
-        If Me.DataGridView2.GetCellCount(DataGridViewElementStates.Selected) = 0 Then
+        If Me.DataGridView2.SelectedCells.Count = 0 Then
             Me.Label2.Visible = True
             Dim a As Integer = 0
             a = (Me.Size.Width - Me.Label2.Width) / 2
             Me.Label2.Location = New System.Drawing.Point(a, 151)
+            Me.Label2.BringToFront()
         End If
         If Me.DataGridView2.RowCount > 0 Then
             ' With no row selected, double-click, 処方表示 and 地図表示 do nothing until the user picks a
@@ -182,7 +183,7 @@ Public Class Form2
 
     '選択した行の情報を次フォームに渡す
     Private Sub DataGridView2_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView2.DoubleClick
-        If Me.DataGridView2.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If Me.DataGridView2.SelectedCells.Count > 0 Then
             ' These reads rely on FullRowSelect with MultiSelect off, so the selected cells belong
             ' to one row.
             pay_code = Me.DataGridView2.SelectedCells.Item(0).Value
@@ -205,7 +206,7 @@ Public Class Form2
     End Sub
     '処方表示へ次画面( Form3 )を開く
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        If Me.DataGridView2.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If Me.DataGridView2.SelectedCells.Count > 0 Then
             pay_code = Me.DataGridView2.SelectedCells.Item(0).Value
             knj_name = Me.DataGridView2.SelectedCells.Item(4).Value
             Me.Enabled = False
@@ -302,7 +303,7 @@ Public Class Form2
     End Sub
     '地図表示
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-        If Me.DataGridView2.GetCellCount(DataGridViewElementStates.Selected) > 0 Then
+        If Me.DataGridView2.SelectedCells.Count > 0 Then
             Dim adress As String = Me.DataGridView2.SelectedCells.Item(10).Value
 
             Dim sendadress As String = "http://maps.google.co.jp/maps?hl=ja&q="

@@ -240,7 +240,8 @@ Public Class Form3
     End Function
     Private Sub DataGridView2_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView2.SelectionChanged
         ' Header rows show their selection in LightCyan. Drug and date rows stay white, so their
-        ' selection remains invisible.
+        ' selection remains invisible. Closing the form clears the selection, leaving no cell to read.
+        If DataGridView2.SelectedCells.Count = 0 Then Exit Sub
         If DataGridView2.SelectedCells(0).Value = 1 Then
             DataGridView2.DefaultCellStyle.SelectionForeColor = Color.Black
             DataGridView2.DefaultCellStyle.SelectionBackColor = Color.LightCyan

@@ -50,6 +50,16 @@ Public Class ListTests
     End Sub
 
     <Fact>
+    Public Sub NoDataShowsInFrontOfTheGridOnlyWhenThePeriodHasNoRows()
+        Dim form2 = OpenList(Drug, #4/1/2025#, #4/30/2025#)
+        Assert.True(form2.Label2.Visible)
+        Assert.True(form2.Controls.GetChildIndex(form2.Label2) < form2.Controls.GetChildIndex(form2.DataGridView2))
+
+        form2.Close()
+        Assert.False(OpenList(Drug, #4/1/2026#, #4/30/2026#).Label2.Visible)
+    End Sub
+
+    <Fact>
     Public Sub CsvGoesToTheDesktopReplacingTheOlderFile()
         File.Delete(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "rpp_patret", "patret.ini"))
         Dim desktop = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
