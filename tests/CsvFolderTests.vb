@@ -4,7 +4,7 @@ Imports Xunit
 Public Class CsvFolderTests
     Implements IDisposable
 
-    Private ReadOnly ini As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "rpp_patret", "patret.ini")
+    Private ReadOnly ini As String = Path.Combine(Documents(), "rpp_patret", "patret.ini")
 
     Public Sub Dispose() Implements IDisposable.Dispose
         CloseAll()

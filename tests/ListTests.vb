@@ -61,7 +61,7 @@ Public Class ListTests
 
     <Fact>
     Public Sub CsvGoesToTheDesktopReplacingTheOlderFile()
-        File.Delete(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "rpp_patret", "patret.ini"))
+        File.Delete(Path.Combine(Documents(), "rpp_patret", "patret.ini"))
         Dim desktop = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
         Dim csv = Path.Combine(desktop, "patretcsv.csv")
         Directory.CreateDirectory(desktop)

@@ -32,6 +32,16 @@ Module Sample
         Return database
     End Function
 
+    ''' <summary>
+    ''' My Documents, where the ini file is, with the desktop below it under Mono: the README's test
+    ''' command points HOME at a new folder, so that no user's own files are touched.
+    ''' </summary>
+    Public Function Documents() As String
+        Dim folder = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
+        Assert.StartsWith(Path.GetTempPath(), folder)
+        Return folder
+    End Function
+
     ''' <summary>Fills Form1 and clicks 患者一覧, as a user does; gives the Form2 it opens.</summary>
     Public Function OpenList(ByVal code As String, ByVal hajime As Date, ByVal owari As Date) As Global.WindowsApplication1.Form2
         Dim form1 = Forms().Form1
