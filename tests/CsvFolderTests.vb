@@ -16,11 +16,11 @@ Public Class CsvFolderTests
         Directory.CreateDirectory(Path.GetDirectoryName(ini))
         Dim folder = Path.Combine(Path.GetTempPath(), "patret-csv-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
-        Dim form2 = OpenList(Drug, #4/1/2026#, #4/30/2026#)
+        Dim form2 = OpenList(#4/1/2026#, #4/30/2026#)
         form2.IniFileWrite("PATRET_csv", "csv_folder", folder, form2.documentPath)
         form2.Close()
 
-        form2 = OpenList(Drug, #4/1/2026#, #4/30/2026#)
+        form2 = OpenList(#4/1/2026#, #4/30/2026#)
         Assert.Equal(folder, form2.csv_folder)
         ClickAnsweringMessageBox(form2.Button4)
 

@@ -10,7 +10,7 @@ Public Class ListTests
 
     <Fact>
     Public Sub Form1ListsTheDrugsPatientsInThePeriod()
-        Dim form2 = OpenList(Drug, #4/1/2026#, #4/30/2026#)
+        Dim form2 = OpenList(#4/1/2026#, #4/30/2026#)
 
         Assert.True(form2.Visible)
         Assert.False(Forms().Form1.Enabled)
@@ -25,7 +25,7 @@ Public Class ListTests
 
     <Fact>
     Public Sub KanaSearchSelectsEachMatchThenShowsForm4AtTheEnd()
-        Dim form2 = OpenList(Drug, #4/1/2026#, #4/30/2026#)
+        Dim form2 = OpenList(#4/1/2026#, #4/30/2026#)
         Dim grid = form2.DataGridView2
 
         form2.Button3.PerformClick()
@@ -51,12 +51,12 @@ Public Class ListTests
 
     <Fact>
     Public Sub NoDataShowsInFrontOfTheGridOnlyWhenThePeriodHasNoRows()
-        Dim form2 = OpenList(Drug, #4/1/2025#, #4/30/2025#)
+        Dim form2 = OpenList(#4/1/2025#, #4/30/2025#)
         Assert.True(form2.Label2.Visible)
         Assert.True(form2.Controls.GetChildIndex(form2.Label2) < form2.Controls.GetChildIndex(form2.DataGridView2))
 
         form2.Close()
-        Assert.False(OpenList(Drug, #4/1/2026#, #4/30/2026#).Label2.Visible)
+        Assert.False(OpenList(#4/1/2026#, #4/30/2026#).Label2.Visible)
     End Sub
 
     <Fact>
@@ -66,7 +66,7 @@ Public Class ListTests
         Dim csv = Path.Combine(desktop, "patretcsv.csv")
         Directory.CreateDirectory(desktop)
         File.WriteAllText(csv, "older" & vbCrLf)
-        Dim form2 = OpenList(Drug, #4/1/2026#, #4/30/2026#)
+        Dim form2 = OpenList(#4/1/2026#, #4/30/2026#)
 
         ClickAnsweringMessageBox(form2.Button4)
 

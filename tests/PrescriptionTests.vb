@@ -22,7 +22,7 @@ Public Class PrescriptionTests
 
     <Fact>
     Public Sub ShowsTheSelectedPrescriptionUntilClosed()
-        Dim form2 = OpenList(Drug, #4/1/2026#, #4/30/2026#)
+        Dim form2 = OpenList(#4/1/2026#, #4/30/2026#)
 
         Dim form3 = ShowPrescription(form2, 2)
 
@@ -43,7 +43,7 @@ Public Class PrescriptionTests
 
     <Fact>
     Public Sub EachDosageFormHasItsColourAndCount()
-        Dim form2 = OpenList(Drug, #4/1/2026#, #5/31/2026#)
+        Dim form2 = OpenList(#4/1/2026#, #5/31/2026#)
         Dim headers As New List(Of String)
 
         For row As Integer = 0 To form2.DataGridView2.RowCount - 1

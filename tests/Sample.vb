@@ -43,11 +43,11 @@ Module Sample
     End Function
 
     ''' <summary>Fills Form1 and clicks 患者一覧, as a user does; gives the Form2 it opens.</summary>
-    Public Function OpenList(ByVal code As String, ByVal hajime As Date, ByVal owari As Date) As Global.WindowsApplication1.Form2
+    Public Function OpenList(ByVal hajime As Date, ByVal owari As Date) As Global.WindowsApplication1.Form2
         Dim form1 = Forms().Form1
         form1.Show()
         form1.TextBox1.Text = SampleDatabase()
-        form1.TextBox2.Text = code
+        form1.TextBox2.Text = Drug
         form1.TextBox3.Text = DrugName
         form1.DateTimePicker1.Value = hajime
         form1.DateTimePicker2.Value = owari
