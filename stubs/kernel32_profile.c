@@ -106,14 +106,30 @@ static int find_section(char **lines, int count, const char *section, int *end)
     return start;
 }
 
+/* Finds the line of the section (from its header line start, -1 for none, to end) that sets the
+ * key, or -1; gives that key's value as a new string when value is not NULL. */
+static int find_key(char **lines, int start, int end, const char *key, char **value)
+{
+    int i;
+    char *found;
+    for (i = start + 1; start >= 0 && i < end; i++)
+        if ((found = key_value(lines[i], key))) {
+            if (value)
+                *value = found;
+            else
+                free(found);
+            return i;
+        }
+    return -1;
+}
+
 int GetPrivateProfileStringA(const char *lpAppName, const char *lpKeyName, const char *lpDefault,
                              char *lpReturnedString, int nSize, const char *lpFileName)
 {
-    int count, end, i, n;
+    int count, end = 0, n;
     char **lines = read_lines(lpFileName, &count), *value = NULL;
     int start = find_section(lines, count, lpAppName, &end);
-    for (i = start + 1; start >= 0 && i < end && !value; i++)
-        value = key_value(lines[i], lpKeyName);
+    find_key(lines, start, end, lpKeyName, &value);
     if (!value)
         value = strdup(lpDefault ? lpDefault : "");
     free_lines(lines, count);
@@ -133,15 +149,11 @@ int GetPrivateProfileStringA(const char *lpAppName, const char *lpKeyName, const
 int WritePrivateProfileStringA(const char *lpAppName, const char *lpKeyName, const char *lpString,
                                const char *lpFileName)
 {
-    int count, end = 0, i, at = -1, last;
-    char **lines = read_lines(lpFileName, &count), *file_path, *value;
+    int count, end = 0, i, last;
+    char **lines = read_lines(lpFileName, &count), *file_path;
     int start = find_section(lines, count, lpAppName, &end);
+    int at = find_key(lines, start, end, lpKeyName, NULL);
     FILE *f;
-    for (i = start + 1; start >= 0 && i < end && at < 0; i++)
-        if ((value = key_value(lines[i], lpKeyName))) {
-            free(value);
-            at = i;
-        }
     file_path = unix_path(lpFileName);
     f = fopen(file_path, "wb");
     free(file_path);
