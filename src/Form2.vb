@@ -37,8 +37,8 @@ Public Class Form2
 
     Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' Any failure from here on (missing database, missing column) moves on to the next
-        ' statement without a message, so the form can still open showing only "NO DATA".
+        ' Any failure from here on moves on to the next statement, so the form can still open
+        ' showing only "NO DATA". A failing query (missing database, missing column) is shown first.
         On Error Resume Next
 
         ' The ini file sits under Documents\rpp_patret. When it or the key is absent, the CSV goes
@@ -74,6 +74,9 @@ Public Class Form2
 
         'SQLによる作成されたレコードをDataTableに入れる
         da.Fill(dt)
+        If Err.Number <> 0 Then
+            Windows.Forms.MessageBox.Show("患者一覧を読み込めませんでした。" & vbCrLf & Err.Description)
+        End If
         '行数の自動変更
         Me.DataGridView1.DataSource = dt
         Me.DataGridView1.AutoSizeRowsMode = DataGridViewAutoSizeRowsMode.AllCells
@@ -225,17 +228,20 @@ Public Class Form2
             If Not Me.TextBox1.Text = "" Then
                 kensaku_moji = StrConv(StrConv(TextBox1.Text, VbStrConv.Katakana), VbStrConv.Narrow)
                 Do While kensaku_gyou < Me.DataGridView2.RowCount
-                    ' Matching uses the patank column (5) with Like. The characters * ? # [ typed
-                    ' by the user act as patterns, not literals.
-                    If (Me.DataGridView2.Item(5, kensaku_gyou).Value.ToString() Like "*" & StrConv(StrConv(TextBox1.Text, VbStrConv.Katakana), VbStrConv.Narrow) & "*") Then
+                    ' Matching uses the patank column (5) with Like. The characters * ? # typed by
+                    ' the user act as patterns, not literals; [ is matched as itself.
+                    If (Me.DataGridView2.Item(5, kensaku_gyou).Value.ToString() Like "*" & Replace(StrConv(StrConv(TextBox1.Text, VbStrConv.Katakana), VbStrConv.Narrow), "[", "[[]") & "*") Then
+                        ' Only the match stays selected, as 処方表示 and 地図表示 read the first selected cells.
+                        Me.DataGridView2.ClearSelection()
                         Me.DataGridView2.Rows(kensaku_gyou).Selected = True
                         Me.DataGridView2.FirstDisplayedScrollingRowIndex = kensaku_gyou
                         kensaku_gyou = kensaku_gyou + 1
-                        Exit Do
+                        Exit Sub
                     End If
                     kensaku_gyou = kensaku_gyou + 1
                 Loop
-                ' Reaching the end shows Form4 and wraps the next search back to row 0.
+                ' Reaching the end with no further match shows Form4 and wraps the next search
+                ' back to row 0.
                 If kensaku_gyou = Me.DataGridView2.RowCount Then
                     Form4.Show()
                     Me.Enabled = False

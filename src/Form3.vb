@@ -3,6 +3,8 @@ Public Class Form3
     Private Sub Form3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Every failing statement below is skipped and the next one runs. With an empty result,
         ' each read of row 0 fails, so the rows already added stay blank and no error is shown.
+        ' A failing query (no database file, a missing table or column) is shown, and the form
+        ' closes.
         On Error Resume Next
         Label1.Text = Form2.knj_name + " 様"
         ' The Jet 4.0 provider exists only for 32-bit processes, so the program must run as
@@ -25,6 +27,11 @@ Public Class Form3
         ' single ? in the WHERE clause.
         cncommand.Parameters.AddWithValue("?", Form2.pay_code)
         adapter.Fill(table)
+        If Err.Number <> 0 Then
+            Windows.Forms.MessageBox.Show("処方内容を読み込めませんでした。" & vbCrLf & Err.Description)
+            Me.Close()
+            Exit Sub
+        End If
         ' The column indices below follow the SELECT order: 0 stmday, 1 outdate, 2 medname, 3
         ' docname, 4 infocode, 5 takemode, 6 taketimes, 7 taketime, 8 days, 9 yakname, 10 heft, 11
         ' yakunit. Reordering the SELECT shifts them all.
@@ -242,7 +249,7 @@ Public Class Form3
         ' Header rows show their selection in LightCyan. Drug and date rows stay white, so their
         ' selection remains invisible. Closing the form clears the selection, leaving no cell to read.
         If DataGridView2.SelectedCells.Count = 0 Then Exit Sub
-        If DataGridView2.SelectedCells(0).Value = 1 Then
+        If DataGridView2.Item(0, DataGridView2.SelectedCells(0).RowIndex).Value = 1 Then
             DataGridView2.DefaultCellStyle.SelectionForeColor = Color.Black
             DataGridView2.DefaultCellStyle.SelectionBackColor = Color.LightCyan
         Else

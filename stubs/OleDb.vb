@@ -1,7 +1,8 @@
 ' Stand-in for the Jet 4.0 OLE DB provider (System.Data.OleDb), which Mono does not implement.
 ' Compiled into the program only where the OS is not Windows. The file that the connection
-' string's Data Source names is opened as a SQLite database through Mono.Data.Sqlite, and the
-' forms' SQL runs unchanged, the ? parameters bound in the order they are added.
+' string's Data Source names is opened as a SQLite database through Mono.Data.Sqlite (a missing
+' file is an error, as with Jet), and the forms' SQL runs unchanged, the ? parameters bound in the
+' order they are added.
 Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
@@ -14,7 +15,7 @@ Namespace Global.System.Data.OleDb
         Public Sub New(ByVal connectionString As String)
             Dim builder As New Common.DbConnectionStringBuilder()
             builder.ConnectionString = connectionString
-            connection = New SqliteConnection(New SqliteConnectionStringBuilder() With {.DataSource = builder("Data Source")}.ToString())
+            connection = New SqliteConnection(New SqliteConnectionStringBuilder() With {.DataSource = builder("Data Source"), .FailIfMissing = True}.ToString())
         End Sub
 
         Public Function CreateCommand() As OleDbCommand

@@ -39,7 +39,12 @@ Public Class ListTests
 
         form2.Button3.PerformClick()
         Assert.True(grid.Rows(2).Selected)
+        Assert.Equal(1, grid.SelectedRows.Count)
         Dim form4 = Forms().Form4
+        Assert.False(form4.Visible)
+        Assert.True(form2.Enabled)
+
+        form2.Button3.PerformClick()
         Assert.True(form4.Visible)
         Assert.False(form2.Enabled)
 
@@ -50,13 +55,19 @@ Public Class ListTests
     End Sub
 
     <Fact>
-    Public Sub NoDataShowsInFrontOfTheGridOnlyWhenThePeriodHasNoRows()
+    Public Sub NoDataShowsInFrontOfTheGridWhenNothingIsListedAndAFailingQueryIsReported()
         Dim form2 = OpenList(#4/1/2025#, #4/30/2025#)
         Assert.True(form2.Label2.Visible)
         Assert.True(form2.Controls.GetChildIndex(form2.Label2) < form2.Controls.GetChildIndex(form2.DataGridView2))
 
         form2.Close()
         Assert.False(OpenList(#4/1/2026#, #4/30/2026#).Label2.Visible)
+
+        Forms().Form2.Close()
+        Dim missing = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".mdb")
+        Forms().Form1.TextBox1.Text = missing
+        Assert.True(ClickAnsweringMessageBox(Forms().Form1.Button1))
+        Assert.True(Forms().Form2.Label2.Visible)
     End Sub
 
     <Fact>

@@ -15,6 +15,15 @@ Public Class PrescriptionTests
         Return Forms().Form3
     End Function
 
+    ''' <summary>Clicks the cell with the mouse.</summary>
+    Private Shared Sub Click(ByVal grid As DataGridView, ByVal column As Integer, ByVal row As Integer)
+        Dim cell = grid.GetCellDisplayRectangle(column, row, False)
+        Dim mouse As New MouseEventArgs(MouseButtons.Left, 1, cell.X + 5, cell.Y + 5, 0)
+        For Each handler In {"OnMouseDown", "OnMouseUp"}
+            GetType(DataGridView).GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(grid, {mouse})
+        Next
+    End Sub
+
     ''' <summary>Form3's rows as "marker|text|amount".</summary>
     Private Shared Function Rows(ByVal form3 As Global.WindowsApplication1.Form3) As IEnumerable(Of String)
         Return form3.DataGridView2.Rows.Cast(Of DataGridViewRow)().Select(Function(row) String.Join("|", row.Cells(0).Value, row.Cells(1).Value, row.Cells(2).Value))
@@ -36,7 +45,28 @@ Public Class PrescriptionTests
                       "|　　　　ロキソプロフェン錠60mg|3錠",
                       "1|　　外用　　1日2回　　朝・夕|",
                       "|　　　　ケトプロフェンテープ20mg|14枚"}, Rows(form3))
+        Click(form3.DataGridView2, 1, 5)
+        Assert.Equal(Drawing.Color.LightCyan, form3.DataGridView2.DefaultCellStyle.SelectionBackColor)
+        Click(form3.DataGridView2, 1, 0)
+        Assert.Equal(Drawing.Color.White, form3.DataGridView2.DefaultCellStyle.SelectionBackColor)
         form3.Button1.PerformClick()
+        Assert.True(form3.IsDisposed)
+        Assert.True(form2.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub AFailingQueryIsShownAndClosesThePrescription()
+        Dim form2 = OpenList(#4/1/2026#, #4/30/2026#)
+        Dim database = SampleDatabase()
+        Dim form3 = Forms().Form3
+        IO.File.Move(database, database & ".away")
+        Try
+            form2.DataGridView2.CurrentCell = form2.DataGridView2(3, 0)
+            Assert.True(ClickAnsweringMessageBox(form2.Button2))
+        Finally
+            IO.File.Move(database & ".away", database)
+        End Try
+
         Assert.True(form3.IsDisposed)
         Assert.True(form2.Enabled)
     End Sub

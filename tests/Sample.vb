@@ -55,14 +55,16 @@ Module Sample
         Return Forms().Form2
     End Function
 
-    ''' <summary>Clicks the button, answering the modal box that it opens.</summary>
-    Public Sub ClickAnsweringMessageBox(ByVal button As Button)
+    ''' <summary>Clicks the button, answering the modal box that it opens; tells whether one opened.</summary>
+    Public Function ClickAnsweringMessageBox(ByVal button As Button) As Boolean
+        Dim answered = False
         Dim timer As New Timer() With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each form As Form In Application.OpenForms
                                        If form.Modal Then
                                            timer.Stop()
                                            form.Close()
+                                           answered = True
                                            Exit For
                                        End If
                                    Next
@@ -70,7 +72,8 @@ Module Sample
         timer.Start()
         button.PerformClick()
         timer.Dispose()
-    End Sub
+        Return answered
+    End Function
 
     ''' <summary>Closes every form still open, so each test starts anew.</summary>
     Public Sub CloseAll()
