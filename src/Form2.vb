@@ -56,7 +56,6 @@ Public Class Form2
         Dim cm As OleDb.OleDbCommand
         Dim da As OleDb.OleDbDataAdapter
         Dim dt As New DataTable
-        Dim i As Integer = 0
         Dim s As Integer
         'コマンドを作る
         cm = cn.CreateCommand()
@@ -313,8 +312,6 @@ Public Class Form2
             Dim adress As String = Me.DataGridView2.SelectedCells.Item(10).Value
 
             Dim sendadress As String = "http://maps.google.co.jp/maps?hl=ja&q="
-
-            Dim encSJIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("shift_jis")
 
             ' UrlEncode encodes in UTF-8, which matches the ie=UTF-8 parameter.
             sendadress = sendadress + System.Web.HttpUtility.UrlEncode(adress) & "&lr=lang_ja&um=1&ie=UTF-8&sa=N&tab=wl&z=15"

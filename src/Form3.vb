@@ -197,8 +197,6 @@ Public Class Form3
             DataGridView2.Rows(cnt1).Height = 18
             cnt1 += 1
         Loop
-        Dim cnt2 As Integer = 0
-        cnt2 = (Me.Size.Width - Label1.Width) / 2
         Label1.Location = New Point(10, 5)
         DataGridView2.RowHeadersVisible = False
         DataGridView2.ColumnHeadersVisible = False
