@@ -95,7 +95,6 @@ Public Class Form2
         Me.DataGridView1.Columns.Item(6).Width = 250
 
         Me.Label1.Text = Form1.yak_name & " (" & Form1.kikan_hajime & "～" & Form1.kikan_owari & ")"
-        s = 0
         s = (Me.Size.Width - Me.Label1.Width) / 2
         Me.Label1.Location = New System.Drawing.Point(s, 36)
 
@@ -259,10 +258,9 @@ Public Class Form2
     Private Sub CSVファイル出力フォルダToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CSVファイル出力フォルダToolStripMenuItem.Click
         If Me.FolderBrowserDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             '選択されたフォルダフルパス取得
-            Dim csv_folder1 As String = FolderBrowserDialog1.SelectedPath
-            csv_folder = csv_folder1
+            csv_folder = FolderBrowserDialog1.SelectedPath
             'フォルダフルパスを表示．
-            Windows.Forms.MessageBox.Show(csv_folder1 + " が選択されました。")
+            Windows.Forms.MessageBox.Show(csv_folder + " が選択されました。")
             'iniファイルにcsv保存場所記載
             IniFileWrite("PATRET_csv", "csv_folder", csv_folder, documentPath)
 
@@ -276,12 +274,10 @@ Public Class Form2
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
         If Me.DataGridView2.RowCount > 0 Then
             ' 既ファイル存在する時は削除
-            Dim csv_filename1 As String = csv_filename
-
             ' The writers below open the file in append mode, so the old file must be deleted
             ' first. Otherwise each export would add onto the previous one.
-            If System.IO.File.Exists(csv_filename1) Then
-                System.IO.File.Delete(csv_filename1)
+            If System.IO.File.Exists(csv_filename) Then
+                System.IO.File.Delete(csv_filename)
             End If
 
             '見出し部書込

@@ -9,8 +9,7 @@ Public Class Form3
         Label1.Text = Form2.knj_name + " 様"
         ' The Jet 4.0 provider exists only for 32-bit processes, so the program must run as
         ' 32-bit.
-        Dim connet As String = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Form1.dir_mdb
-        Dim cn As New OleDbConnection(connet)
+        Dim cn As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + Form1.dir_mdb)
         Dim cncommand As OleDbCommand = cn.CreateCommand()
         Dim adapter As New OleDbDataAdapter(cncommand)
         Dim table As New DataTable()
